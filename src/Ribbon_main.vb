@@ -1,0 +1,16 @@
+Imports System.Windows
+Imports Microsoft.Office.Tools.Ribbon
+Imports Microsoft.Office.Core
+Public Class Ribbon_main
+
+    Private Sub Download_Click(ByVal sender As Object, ByVal e As RibbonControlEventArgs) Handles tools.Click
+        ' True from the version check blocks opening; otherwise each click opens a new window.
+        If upload.check_Program_version() Then
+            Exit Sub
+        Else
+            Dim f As New Plugs
+            f.Show()
+        End If
+
+    End Sub
+End Class

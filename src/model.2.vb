@@ -1,0 +1,150 @@
+Imports Microsoft.Office.Interop
+
+Partial Public Class model
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Builds a drop, create and load script from the active sheet, with every field typed as
+    ''' string. cNo, commentNo and sampleNo are rows in row layout and columns in column layout.
+    ''' trans_flag 1 passes names through getpy, 2 through geten, and any other value leaves them
+    ''' unchanged.
+    ''' </summary>
+    Public Function create_Hive_SQL_from_exl(db_Name As String, cNo As Integer, commentNo As Integer, trans_flag As Integer, sampleNo As Integer)
+        Dim exl_workbook As Excel.Workbook
+        Dim exl_worksheet As Object
+        exl_workbook = Globals.ThisAddIn.Application.ActiveWorkbook
+        exl_worksheet = exl_workbook.ActiveSheet
+        Dim a, b, c, d As String
+        Dim i, j As Long
+        Dim k As Long
+        Dim result As String
+        c = ""
+        j = exl_worksheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
+        d = exl_worksheet.Name
+        a = "drop table if exists " + db_Name + ";" + vbCrLf + vbCrLf + "create table " + db_Name + "(" + vbCrLf
+
+        '-----------列布局--------------
+        If CheckBox_column.Checked Then
+
+            ' Searching up from row 250 finds the last filled row in the name column, so names
+            ' below row 250 are never read. Every row from 1 to that row becomes a field,
+            ' including blank ones.
+            i = exl_worksheet.Cells(250, cNo).End(Excel.XlDirection.xlUp).Row
+            For k = 1 To i
+                b = exl_worksheet.Cells(k, cNo).value
+                If trans_flag = 1 Then
+                    b = getpy(b)
+                ElseIf trans_flag = 2 Then
+                    b = geten(b)
+                End If
+                If sampleNo > 0 Then
+                    ' Appending "" turns an empty cell into an empty string. With sampleNo 0, c
+                    ' stays "" and only the comment is written.
+                    c = exl_worksheet.Cells(k, sampleNo).value & ""
+                End If
+
+                a = a & "`" & b & "`  string comment '" & exl_worksheet.Cells(k, commentNo).value & "  " & c & "'," & vbCrLf
+            Next
+        Else
+            ' Searching left from column 250 gives the last filled column in the name row, so
+            ' names past column 250 are never read.
+            j = exl_worksheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
+            For k = 1 To j
+                b = exl_worksheet.Cells(cNo, k).value
+                If trans_flag = 1 Then
+                    b = getpy(b)
+                ElseIf trans_flag = 2 Then
+                    b = geten(b)
+                End If
+                If sampleNo > 0 Then
+                    c = exl_worksheet.Cells(sampleNo, k).value & ""
+                End If
+                a = a & "`" & b & "`  string comment '" & exl_worksheet.Cells(commentNo, k).value & "  " & c & "'," & vbCrLf
+            Next
+
+        End If
+        ' Every field line ends with a comma, so this last column closes the list without one.
+        a = a + "uploadTime string" + vbCrLf
+        a = a + ")" + "comment '手工数据:" + d + "'" + vbCrLf
+        a = a + "row format delimited fields terminated by ',' ;" & vbCrLf
+        a = a + "--partitioned by (xxxx string) stored as parquet;" + vbCrLf + vbCrLf
+        a = a + "load data inpath '/user/hive/etl/" + db_Name + "' into table " + db_Name + ";"
+
+        ' Lower case wins when both boxes are checked. Either one changes the whole script,
+        ' including the table name, comments and load path.
+        If CheckBox_lower.Checked = True Then
+            result = a.ToLower
+        ElseIf CheckBox_upper.Checked = True Then
+            result = a.ToUpper
+        Else
+            result = a
+        End If
+
+        create_Hive_SQL_from_exl = result
+    End Function
+    Public Function create_Kudu_SQL_from_exl(db_Name As String, cNo As Integer, commentNo As Integer, trans_flag As Integer, sampleNo As Integer)
+        Dim exl_workbook As Excel.Workbook
+        Dim exl_worksheet As Object
+        exl_workbook = Globals.ThisAddIn.Application.ActiveWorkbook
+        exl_worksheet = exl_workbook.ActiveSheet
+        Dim a, b, c, d As String
+        Dim i, j As Long
+        Dim k As Long
+        Dim result As String
+        c = ""
+
+        j = exl_worksheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
+        d = exl_worksheet.Name
+        a = "drop table if exists " + db_Name + ";" + vbCrLf + vbCrLf + "create table " + db_Name + "(" + vbCrLf
+
+        '-----------列布局--------------
+        If CheckBox_column.Checked Then
+
+            i = exl_worksheet.Cells(250, cNo).End(Excel.XlDirection.xlUp).Row
+            For k = 1 To i
+                b = exl_worksheet.Cells(k, cNo).value
+                If trans_flag = 1 Then
+                    b = getpy(b)
+                ElseIf trans_flag = 2 Then
+                    b = geten(b)
+                End If
+                If sampleNo > 0 Then
+                    c = exl_worksheet.Cells(k, sampleNo).value & ""
+                End If
+
+                a = a & "`" & b & "`  string comment '" & exl_worksheet.Cells(k, commentNo).value & "  " & c & "'," & vbCrLf
+
+            Next
+        Else
+            j = exl_worksheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
+            For k = 1 To j
+                b = exl_worksheet.Cells(cNo, k).value
+                If trans_flag = 1 Then
+                    b = getpy(b)
+                ElseIf trans_flag = 2 Then
+                    b = geten(b)
+                End If
+                If sampleNo > 0 Then
+                    c = exl_worksheet.Cells(sampleNo, k).value & ""
+                End If
+                a = a & "`" & b & "`  string comment '" & exl_worksheet.Cells(commentNo, k).value & "  " & c & "'," & vbCrLf
+            Next
+        End If
+        ' Here the comma stays, because the primary key clause follows.
+        a = a + "uploadTime string," + vbCrLf
+        a = a + "PRIMARY KEY(xx,xx)" + vbCrLf
+        a = a + ")PARTITION BY HASH (id) PARTITIONS 3" + vbCrLf
+        a = a + "STORED AS KUDU;" + vbCrLf + vbCrLf
+
+        If CheckBox_lower.Checked = True Then
+            result = a.ToLower
+        ElseIf CheckBox_upper.Checked = True Then
+            result = a.ToUpper
+        Else
+            result = a
+        End If
+
+        create_Kudu_SQL_from_exl = result
+    End Function
+
+End Class
