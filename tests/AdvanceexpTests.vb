@@ -50,6 +50,11 @@ Public Class AdvanceexpTests
         Assert.Equal(5, lines.Length)
         Assert.Equal({&HFF, &HFE}, IO.File.ReadAllBytes(Path.Combine(Book().Path, "data" & today & ".csv")).Take(2).Select(Function(b) CInt(b)))
         Assert.StartsWith("共导出4行3列记录到文件:", form.TextBox_result_label.Text)
+        Dim desktop As String = Folder()
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", desktop)
+        form.RadioButton_desktop.Checked = True
+        form.Button_savecsv.PerformClick()
+        Assert.True(File.Exists(Path.Combine(desktop, "data" & today & ".csv")))
     End Sub
 
     <Fact>
@@ -124,7 +129,6 @@ Public Class AdvanceexpTests
         first.TextBox_split.Text = ";"
         first.CheckBox_gentime.Checked = True
         first.CheckBox_format_text.Checked = True
-        first.RadioButton_desktop.Checked = False
         Export(first)
         first.TextBox_split.Text = "|"
         Dim second As advanceexp = Open()
