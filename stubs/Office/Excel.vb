@@ -185,10 +185,16 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        Private ReadOnly Property WholeRows As Boolean
+            Get
+                Return Column = 1 AndAlso lastColumn = Worksheet.ColumnCount
+            End Get
+        End Property
+
         ' The number of rows of a range of whole rows, else of cells.
         Public ReadOnly Property Count As Integer
             Get
-                If Column = 1 AndAlso lastColumn = Worksheet.ColumnCount Then Return lastRow - Row + 1
+                If WholeRows Then Return lastRow - Row + 1
                 Return (lastRow - Row + 1) * (lastColumn - Column + 1)
             End Get
         End Property
@@ -214,13 +220,12 @@ Namespace Microsoft.Office.Interop.Excel
         ' Hidden applies to the rows of a range of whole rows, else to its columns.
         Public Property Hidden As Boolean
             Get
-                If Column = 1 AndAlso lastColumn = Worksheet.ColumnCount Then Return Sheet.HiddenRows.Contains(Row)
+                If WholeRows Then Return Sheet.HiddenRows.Contains(Row)
                 Return Sheet.HiddenColumns.Contains(Column)
             End Get
             Set(ByVal value As Boolean)
-                Dim wholeRows As Boolean = Column = 1 AndAlso lastColumn = Worksheet.ColumnCount
-                Dim hiddenSet As HashSet(Of Integer) = If(wholeRows, Sheet.HiddenRows, Sheet.HiddenColumns)
-                For i As Integer = If(wholeRows, Row, Column) To If(wholeRows, lastRow, lastColumn)
+                Dim hiddenSet As HashSet(Of Integer) = If(WholeRows, Sheet.HiddenRows, Sheet.HiddenColumns)
+                For i As Integer = If(WholeRows, Row, Column) To If(WholeRows, lastRow, lastColumn)
                     If value Then hiddenSet.Add(i) Else hiddenSet.Remove(i)
                 Next
             End Set
