@@ -49,11 +49,12 @@ Public Module DataService
 
     Private Function Answer(ByVal url As Uri, ByVal form As Specialized.NameValueCollection, ByVal folder As String) As String
         If url.AbsolutePath = "/translate" Then
-            Dim english As String = form("i")
+            Dim chinese As String = form("i")
+            Dim english As String = chinese
             For Each entry As String In File.ReadAllLines(Path.Combine(folder, "glossary.txt"))
-                If entry.StartsWith(form("i") & "=") Then english = entry.Substring(form("i").Length + 1)
+                If entry.StartsWith(chinese & "=") Then english = entry.Substring(chinese.Length + 1)
             Next
-            Return "{""type"":""ZH_CN2EN"",""errorCode"":0,""translateResult"":[[{""src"":""" & form("i") & """,""tgt"":""" & english & """}]]}" & vbLf
+            Return "{""type"":""ZH_CN2EN"",""errorCode"":0,""translateResult"":[[{""src"":""" & chinese & """,""tgt"":""" & english & """}]]}" & vbLf
         End If
         Select Case Web.HttpUtility.ParseQueryString(url.Query)("i")
             Case "version"
