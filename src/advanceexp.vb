@@ -96,7 +96,12 @@ Public Class advanceexp
     End Sub
 
     Private Sub Button_savecsv_Click(sender As Object, e As EventArgs) Handles Button_savecsv.Click
-        saveTextFile_exl(Me.TextBox_startrow.Text, Me.TextBox_valuecolumn.Text, Me.CheckBox_head.Checked, Me.ComboBox_code.Text, Me.TextBox_split.Text, Me.CheckBox_gentime.Checked, Me.TextBox_mlevel.Text, Me.TextBox_startcol.Text, Me.TextBox_titlerow.Text, Me.RadioButton_desktop.Checked, Me.CheckBox_Zero.Checked)
+        Try
+            saveTextFile_exl(Me.TextBox_startrow.Text, Me.TextBox_valuecolumn.Text, Me.CheckBox_head.Checked, Me.ComboBox_code.Text, Me.TextBox_split.Text, Me.CheckBox_gentime.Checked, Me.TextBox_mlevel.Text, Me.TextBox_startcol.Text, Me.TextBox_titlerow.Text, Me.RadioButton_desktop.Checked, Me.CheckBox_Zero.Checked)
+        Catch ex As Exception
+            ' A box that does not hold a number cannot be passed on.
+            MsgBox("导出错误，请检查原因:" & ex.Message)
+        End Try
     End Sub
 
     Private Sub TextBox_startrow_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles TextBox_startrow.MouseDoubleClick
@@ -129,12 +134,12 @@ Public Class advanceexp
     End Sub
 
     ''' <summary>
-    ''' A value column above 0 turns on unpivot settings and recounts header levels. Empty text or 0
-    ''' disables them.
+    ''' A value column above 0 turns on unpivot settings and recounts header levels. Empty text, 0 or
+    ''' text that is not a number disables them.
     ''' </summary>
     Private Sub TextBox_valuecolumn_TextChanged(sender As Object, e As EventArgs) Handles TextBox_valuecolumn.TextChanged
         If Me.TextBox_valuecolumn.Text <> "" Then
-            If Int(Me.TextBox_valuecolumn.Text) > 0 Then
+            If Int(Val(Me.TextBox_valuecolumn.Text)) > 0 Then
                 Me.TextBox_mlevel.Enabled = True
                 Me.CheckBox_Zero.Enabled = True
                 Me.mlevel_change()
@@ -434,19 +439,20 @@ Public Class advanceexp
                                 ' topmost level comes first. Example: titlerow 3 and mlevel 2 give
                                 ' "row2,row3,". Merged header cells are read from the top-left
                                 ' cell of their merge area, the only cell in the range that holds
-                                ' the value.
+                                ' the value. As in the other fields, the delimiter, CR and LF are
+                                ' removed from the header levels and the value.
                                 For m = 0 To mlevel - 1 '回朔过滤
                                     If currentsheet.Cells(titlerow - m, j).MergeCells Then
-                                        leftcell = currentsheet.Cells(titlerow - m, j).MergeArea.Cells(1, 1).value & de & leftcell
+                                        leftcell = Replace(Replace(Replace(currentsheet.Cells(titlerow - m, j).MergeArea.Cells(1, 1).value & "", de, ""), Chr(10), ""), Chr(13), "") & de & leftcell
                                     Else
-                                        leftcell = currentsheet.Cells(titlerow - m, j).value & de & leftcell
+                                        leftcell = Replace(Replace(Replace(currentsheet.Cells(titlerow - m, j).value & "", de, ""), Chr(10), ""), Chr(13), "") & de & leftcell
                                     End If
 
                                 Next
                                 ' One output line per non-empty value cell, made of the dimension
                                 ' fields, the header levels, the value and the optional time
                                 ' field.
-                                datastr = datastr3 & leftcell & validdata & col_extra_data
+                                datastr = datastr3 & leftcell & Replace(Replace(Replace(validdata, de, ""), Chr(10), ""), Chr(13), "") & col_extra_data
                                 If Me.RadioButton_sheet.Checked Then
                                     writesheetline(mytextfile, datastr, de, sheetline)
                                     sheetline = sheetline + 1
@@ -566,7 +572,11 @@ Public Class advanceexp
                         ' After the loop above, j equals rightcell, so these checks apply to the
                         ' last column.
                         If Me.CheckBox_validate.Checked = True And checkarr(j) And kk > start_row Then
-                            lastlevel = currentsheet.Cells(kk - 1, j).value
+                            If Me.CheckBox_format_text.Checked Then
+                                lastlevel = currentsheet.Cells(kk - 1, j).text
+                            Else
+                                lastlevel = currentsheet.Cells(kk - 1, j).value
+                            End If
 
                             If string_format_check(validdata, lastlevel) Then
                                 Globals.ThisAddIn.Application.Goto(currentsheet.Cells(kk - 1, j), True)
@@ -791,9 +801,8 @@ Public Class advanceexp
             If fkey <> "" Then
                 Try
                     ' The third "|" field of the first line is a saved settings string in
-                    ' setConfig's format. A line without it throws, and then the key is not
-                    ' stored.
-                    fkey = Trim(Split(Split(fkey, vbCrLf)(0), "|")(2))    '   取第一行有用数据
+                    ' setConfig's format. A line without it brings no settings.
+                    fkey = Trim(Split(Split(fkey, vbCrLf)(0) & "|", "|")(2))    '   取第一行有用数据
                     If fkey <> "" Then
                         setConfig(fkey)
                         saveConfig("upload_setup")

@@ -43,7 +43,7 @@ Partial Public Class model
                     c = exl_worksheet.Cells(k, sampleNo).value & ""
                 End If
 
-                a = a & "`" & b & "`  string comment '" & exl_worksheet.Cells(k, commentNo).value & "  " & c & "'," & vbCrLf
+                a = a & "`" & b & "`  string comment '" & Replace(exl_worksheet.Cells(k, commentNo).value & "  " & c, "'", "\'") & "'," & vbCrLf
             Next
         Else
             ' Searching left from column 250 gives the last filled column in the name row, so
@@ -59,7 +59,7 @@ Partial Public Class model
                 If sampleNo > 0 Then
                     c = exl_worksheet.Cells(sampleNo, k).value & ""
                 End If
-                a = a & "`" & b & "`  string comment '" & exl_worksheet.Cells(commentNo, k).value & "  " & c & "'," & vbCrLf
+                a = a & "`" & b & "`  string comment '" & Replace(exl_worksheet.Cells(commentNo, k).value & "  " & c, "'", "\'") & "'," & vbCrLf
             Next
 
         End If
@@ -112,7 +112,7 @@ Partial Public Class model
                     c = exl_worksheet.Cells(k, sampleNo).value & ""
                 End If
 
-                a = a & "`" & b & "`  string comment '" & exl_worksheet.Cells(k, commentNo).value & "  " & c & "'," & vbCrLf
+                a = a & "`" & b & "`  string comment '" & Replace(exl_worksheet.Cells(k, commentNo).value & "  " & c, "'", "\'") & "'," & vbCrLf
 
             Next
         Else
@@ -127,7 +127,7 @@ Partial Public Class model
                 If sampleNo > 0 Then
                     c = exl_worksheet.Cells(sampleNo, k).value & ""
                 End If
-                a = a & "`" & b & "`  string comment '" & exl_worksheet.Cells(commentNo, k).value & "  " & c & "'," & vbCrLf
+                a = a & "`" & b & "`  string comment '" & Replace(exl_worksheet.Cells(commentNo, k).value & "  " & c, "'", "\'") & "'," & vbCrLf
             Next
         End If
         ' Here the comma stays, because the primary key clause follows.

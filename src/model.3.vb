@@ -75,7 +75,7 @@ Partial Public Class model
                 SQL = SQL & "[" & cell_val & "] nvarchar(255) , --" & currentSheet.Cells(commentNo, i).value & "  " & cell_val1 & vbCrLf
 
                 comment = comment & "EXEC sys.sp_addextendedproperty @name=N'MS_Description', " &
-                    "@value=N'" & currentSheet.Cells(commentNo, i).value & "' , @level0type=N'SCHEMA',@level0name=N'dbo', @level1type=N'TABLE'," & "@level1name=N'TABLE_NAME', @level2type=N'COLUMN',@level2name=N'" & cell_val & "';" + vbCrLf
+                    "@value=N'" & Replace(currentSheet.Cells(commentNo, i).value & "", "'", "''") & "' , @level0type=N'SCHEMA',@level0name=N'dbo', @level1type=N'TABLE'," & "@level1name=N'TABLE_NAME', @level2type=N'COLUMN',@level2name=N'" & cell_val & "';" + vbCrLf
 
             Next
         End If

@@ -21,9 +21,10 @@ Partial Public Class model
         Dim pos As Integer
         Dim postData As String
         Dim url As String = "http://fanyi.youdao.com/translate"
-        postData = "&i=" & str & "&doctype=json&version"
+        postData = "&i=" & System.Net.WebUtility.UrlEncode(str) & "&doctype=json&version"
         response = webconnect.GetWebData(url, postData)
         pos = InStr(response, "tgt")
+        If pos = 0 Then Return str
         ' Skips the six characters of tgt":" and drops the trailing characters that close the
         ' reply.
         response = Mid(response, pos + 6, Len(response) - pos - 11)

@@ -299,22 +299,27 @@ Partial Public Class model
         Else
             stat = 3
         End If
-        'Hive SQL
-        If ComboBox_DB.Text = "HIVE" Or ComboBox_DB.Text = "MYSQL" Then
-            ' The field, comment and sample row or column values are passed as raw text and are
-            ' not parsed or checked here.
-            TextBox_createsql.Text = create_Hive_SQL_from_exl("src_manual.xxx_xxx", TextBox_fieldrow.Text, TextBox_commentrow.Text, stat, TextBox_sample.Text)
-            'MSSQL
-        ElseIf ComboBox_DB.Text = "MSSQL" Then
-            TextBox_createsql.Text = create_MSSQL_SQL_from_exl("[Source].[ztmp].[xxx_xxx]", TextBox_fieldrow.Text, TextBox_commentrow.Text, stat, TextBox_sample.Text)
-            'Kudu
-        ElseIf ComboBox_DB.Text = "Kudu" Then
-            TextBox_createsql.Text = create_Kudu_SQL_from_exl("kudu_manual.xxx_xxx", TextBox_fieldrow.Text, TextBox_commentrow.Text, stat, TextBox_sample.Text)
-            'Oracle
-        ElseIf ComboBox_DB.Text = "Oracle" Then
-            TextBox_createsql.Text = create_ORACLE_SQL_from_exl("manual.xxx_xxx", TextBox_fieldrow.Text, TextBox_commentrow.Text, stat, TextBox_sample.Text)
+        Try
+            'Hive SQL
+            If ComboBox_DB.Text = "HIVE" Or ComboBox_DB.Text = "MYSQL" Then
+                ' The field, comment and sample row or column values are passed as raw text and are
+                ' converted by the call.
+                TextBox_createsql.Text = create_Hive_SQL_from_exl("src_manual.xxx_xxx", TextBox_fieldrow.Text, TextBox_commentrow.Text, stat, TextBox_sample.Text)
+                'MSSQL
+            ElseIf ComboBox_DB.Text = "MSSQL" Then
+                TextBox_createsql.Text = create_MSSQL_SQL_from_exl("[Source].[ztmp].[xxx_xxx]", TextBox_fieldrow.Text, TextBox_commentrow.Text, stat, TextBox_sample.Text)
+                'Kudu
+            ElseIf ComboBox_DB.Text = "Kudu" Then
+                TextBox_createsql.Text = create_Kudu_SQL_from_exl("kudu_manual.xxx_xxx", TextBox_fieldrow.Text, TextBox_commentrow.Text, stat, TextBox_sample.Text)
+                'Oracle
+            ElseIf ComboBox_DB.Text = "Oracle" Then
+                TextBox_createsql.Text = create_ORACLE_SQL_from_exl("manual.xxx_xxx", TextBox_fieldrow.Text, TextBox_commentrow.Text, stat, TextBox_sample.Text)
 
-        End If
+            End If
+        Catch ex As Exception
+            ' A row or column box that does not hold a number stops here with a message.
+            MsgBox(ex.Message)
+        End Try
 
     End Sub
 

@@ -84,6 +84,13 @@ Public Class AdvanceexpTests
         Assert.Equal({"城市,产品,C1,C2,Data", "上海,苹果,2026,一月,120", "上海,苹果,2026,二月,0", "北京,香蕉,2026,二月,5"}, Export(form))
         form.CheckBox_Zero.Checked = False
         Assert.Equal({"城市,产品,C1,C2,Data", "上海,苹果,2026,一月,120", "北京,香蕉,2026,二月,5"}, Export(form))
+        ' A header level keeps its line on one record.
+        Sheet().Cells(2, 3) = "一月" & vbLf & "(件,箱)"
+        Assert.Equal("上海,苹果,2026,一月(件箱),120", Export(form)(1))
+        ' A value column that is not a number turns unpivot off, and the export says why it stops.
+        form.TextBox_valuecolumn.Text = "a"
+        Assert.False(form.TextBox_mlevel.Enabled)
+        Assert.Equal(1, Answering(DialogResult.OK, Sub() form.Button_savecsv.PerformClick()))
     End Sub
 
     <Fact>

@@ -29,6 +29,9 @@ Public Class ModelTests
                      "--partitioned by (xxxx string) stored as parquet;" & vbCrLf & vbCrLf &
                      "load data inpath '/user/hive/etl/src_manual.xxx_xxx' into table src_manual.xxx_xxx;", Script("HIVE"))
         Assert.Equal(Script("HIVE"), Script("MYSQL"))
+        ' An empty row box gives a message, not an error.
+        form.TextBox_fieldrow.Text = ""
+        Assert.Equal(1, Answering(DialogResult.OK, Sub() Script("HIVE")))
     End Sub
 
     <Fact>
