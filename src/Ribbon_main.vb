@@ -1,6 +1,4 @@
-Imports System.Windows
 Imports Microsoft.Office.Tools.Ribbon
-Imports Microsoft.Office.Core
 Public Class Ribbon_main
 
     Private Sub Download_Click(ByVal sender As Object, ByVal e As RibbonControlEventArgs) Handles tools.Click

@@ -1,4 +1,3 @@
-Imports Microsoft.Office.Tools.Excel
 Public Class advanceexp
     ''' <summary>
     ''' The config must be loaded before the lock is applied. Setting transform and the value column

@@ -1,6 +1,4 @@
-Imports Microsoft.Office.Tools.Ribbon
 Partial Public Class model
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Each character goes through pinyin separately; an empty string returns an empty result.

@@ -1,7 +1,6 @@
 Imports Microsoft.Office.Interop
 
 Partial Public Class model
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Builds a drop, create and load script from the active sheet, with every field typed as

@@ -1,7 +1,6 @@
 Imports Excel = Microsoft.Office.Interop.Excel
 
 Partial Public Class model
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Builds the script from the active sheet. cNo is the header row, or the header column when

@@ -1,5 +1,4 @@
 Partial Public Class model
-    Inherits System.Windows.Forms.Form
 
 #Region "共用function"
     ''' <summary>
