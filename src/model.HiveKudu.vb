@@ -13,14 +13,13 @@ Partial Public Class model
         Dim exl_worksheet As Object
         exl_workbook = Globals.ThisAddIn.Application.ActiveWorkbook
         exl_worksheet = exl_workbook.ActiveSheet
-        Dim a, b, c, d As String
+        Dim script, field, sample, sheet_name As String
         Dim i, j As Long
         Dim k As Long
         Dim result As String
-        c = ""
-        j = exl_worksheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
-        d = exl_worksheet.Name
-        a = "drop table if exists " + db_Name + ";" + vbCrLf + vbCrLf + "create table " + db_Name + "(" + vbCrLf
+        sample = ""
+        sheet_name = exl_worksheet.Name
+        script = "drop table if exists " + db_Name + ";" + vbCrLf + vbCrLf + "create table " + db_Name + "(" + vbCrLf
 
         '-----------列布局--------------
         If CheckBox_column.Checked Then
@@ -30,53 +29,53 @@ Partial Public Class model
             ' including blank ones.
             i = exl_worksheet.Cells(250, cNo).End(Excel.XlDirection.xlUp).Row
             For k = 1 To i
-                b = exl_worksheet.Cells(k, cNo).value
+                field = exl_worksheet.Cells(k, cNo).value
                 If trans_flag = 1 Then
-                    b = getpy(b)
+                    field = getpy(field)
                 ElseIf trans_flag = 2 Then
-                    b = geten(b)
+                    field = geten(field)
                 End If
                 If sampleNo > 0 Then
-                    ' Appending "" turns an empty cell into an empty string. With sampleNo 0, c
-                    ' stays "" and only the comment is written.
-                    c = exl_worksheet.Cells(k, sampleNo).value & ""
+                    ' Appending "" turns an empty cell into an empty string. With sampleNo 0,
+                    ' sample stays "" and only the comment is written.
+                    sample = exl_worksheet.Cells(k, sampleNo).value & ""
                 End If
 
-                a = a & "`" & b & "`  string comment '" & Replace(exl_worksheet.Cells(k, commentNo).value & "  " & c, "'", "\'") & "'," & vbCrLf
+                script = script & "`" & field & "`  string comment '" & Replace(exl_worksheet.Cells(k, commentNo).value & "  " & sample, "'", "\'") & "'," & vbCrLf
             Next
         Else
             ' Searching left from column 250 gives the last filled column in the name row, so
             ' names past column 250 are never read.
             j = exl_worksheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
             For k = 1 To j
-                b = exl_worksheet.Cells(cNo, k).value
+                field = exl_worksheet.Cells(cNo, k).value
                 If trans_flag = 1 Then
-                    b = getpy(b)
+                    field = getpy(field)
                 ElseIf trans_flag = 2 Then
-                    b = geten(b)
+                    field = geten(field)
                 End If
                 If sampleNo > 0 Then
-                    c = exl_worksheet.Cells(sampleNo, k).value & ""
+                    sample = exl_worksheet.Cells(sampleNo, k).value & ""
                 End If
-                a = a & "`" & b & "`  string comment '" & Replace(exl_worksheet.Cells(commentNo, k).value & "  " & c, "'", "\'") & "'," & vbCrLf
+                script = script & "`" & field & "`  string comment '" & Replace(exl_worksheet.Cells(commentNo, k).value & "  " & sample, "'", "\'") & "'," & vbCrLf
             Next
 
         End If
         ' Every field line ends with a comma, so this last column closes the list without one.
-        a = a + "uploadTime string" + vbCrLf
-        a = a + ")" + "comment '手工数据:" + d + "'" + vbCrLf
-        a = a + "row format delimited fields terminated by ',' ;" & vbCrLf
-        a = a + "--partitioned by (xxxx string) stored as parquet;" + vbCrLf + vbCrLf
-        a = a + "load data inpath '/user/hive/etl/" + db_Name + "' into table " + db_Name + ";"
+        script = script + "uploadTime string" + vbCrLf
+        script = script + ")" + "comment '手工数据:" + sheet_name + "'" + vbCrLf
+        script = script + "row format delimited fields terminated by ',' ;" & vbCrLf
+        script = script + "--partitioned by (xxxx string) stored as parquet;" + vbCrLf + vbCrLf
+        script = script + "load data inpath '/user/hive/etl/" + db_Name + "' into table " + db_Name + ";"
 
         ' Lower case wins when both boxes are checked. Either one changes the whole script,
         ' including the table name, comments and load path.
         If CheckBox_lower.Checked = True Then
-            result = a.ToLower
+            result = script.ToLower
         ElseIf CheckBox_upper.Checked = True Then
-            result = a.ToUpper
+            result = script.ToUpper
         Else
-            result = a
+            result = script
         End If
 
         create_Hive_SQL_from_exl = result
@@ -86,61 +85,59 @@ Partial Public Class model
         Dim exl_worksheet As Object
         exl_workbook = Globals.ThisAddIn.Application.ActiveWorkbook
         exl_worksheet = exl_workbook.ActiveSheet
-        Dim a, b, c, d As String
+        Dim script, field, sample, sheet_name As String
         Dim i, j As Long
         Dim k As Long
         Dim result As String
-        c = ""
-
-        j = exl_worksheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
-        d = exl_worksheet.Name
-        a = "drop table if exists " + db_Name + ";" + vbCrLf + vbCrLf + "create table " + db_Name + "(" + vbCrLf
+        sample = ""
+        sheet_name = exl_worksheet.Name
+        script = "drop table if exists " + db_Name + ";" + vbCrLf + vbCrLf + "create table " + db_Name + "(" + vbCrLf
 
         '-----------列布局--------------
         If CheckBox_column.Checked Then
 
             i = exl_worksheet.Cells(250, cNo).End(Excel.XlDirection.xlUp).Row
             For k = 1 To i
-                b = exl_worksheet.Cells(k, cNo).value
+                field = exl_worksheet.Cells(k, cNo).value
                 If trans_flag = 1 Then
-                    b = getpy(b)
+                    field = getpy(field)
                 ElseIf trans_flag = 2 Then
-                    b = geten(b)
+                    field = geten(field)
                 End If
                 If sampleNo > 0 Then
-                    c = exl_worksheet.Cells(k, sampleNo).value & ""
+                    sample = exl_worksheet.Cells(k, sampleNo).value & ""
                 End If
 
-                a = a & "`" & b & "`  string comment '" & Replace(exl_worksheet.Cells(k, commentNo).value & "  " & c, "'", "\'") & "'," & vbCrLf
+                script = script & "`" & field & "`  string comment '" & Replace(exl_worksheet.Cells(k, commentNo).value & "  " & sample, "'", "\'") & "'," & vbCrLf
 
             Next
         Else
             j = exl_worksheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
             For k = 1 To j
-                b = exl_worksheet.Cells(cNo, k).value
+                field = exl_worksheet.Cells(cNo, k).value
                 If trans_flag = 1 Then
-                    b = getpy(b)
+                    field = getpy(field)
                 ElseIf trans_flag = 2 Then
-                    b = geten(b)
+                    field = geten(field)
                 End If
                 If sampleNo > 0 Then
-                    c = exl_worksheet.Cells(sampleNo, k).value & ""
+                    sample = exl_worksheet.Cells(sampleNo, k).value & ""
                 End If
-                a = a & "`" & b & "`  string comment '" & Replace(exl_worksheet.Cells(commentNo, k).value & "  " & c, "'", "\'") & "'," & vbCrLf
+                script = script & "`" & field & "`  string comment '" & Replace(exl_worksheet.Cells(commentNo, k).value & "  " & sample, "'", "\'") & "'," & vbCrLf
             Next
         End If
         ' Here the comma stays, because the primary key clause follows.
-        a = a + "uploadTime string," + vbCrLf
-        a = a + "PRIMARY KEY(xx,xx)" + vbCrLf
-        a = a + ")PARTITION BY HASH (id) PARTITIONS 3" + vbCrLf
-        a = a + "STORED AS KUDU;" + vbCrLf + vbCrLf
+        script = script + "uploadTime string," + vbCrLf
+        script = script + "PRIMARY KEY(xx,xx)" + vbCrLf
+        script = script + ")PARTITION BY HASH (id) PARTITIONS 3" + vbCrLf
+        script = script + "STORED AS KUDU;" + vbCrLf + vbCrLf
 
         If CheckBox_lower.Checked = True Then
-            result = a.ToLower
+            result = script.ToLower
         ElseIf CheckBox_upper.Checked = True Then
-            result = a.ToUpper
+            result = script.ToUpper
         Else
-            result = a
+            result = script
         End If
 
         create_Kudu_SQL_from_exl = result
