@@ -9,18 +9,16 @@ Partial Public Class model
     ''' </summary>
     Public Function create_MSSQL_SQL_from_exl(ByVal db_Name As String, ByVal cNo As Integer, ByVal commentNo As Integer, ByVal trans_flag As Integer, ByVal sampleNo As Integer)
         Dim SQL As String
-        Dim SQL_return
         Dim i As Long
         Dim cell_val As String
-        Dim cell_val1 As String
+        Dim sample_val As String
         Dim tableName As String
-        Dim rowNo As Long
+        Dim lastField As Long
         Dim comment As String
         Dim currentWorkbook As Excel.Workbook = Globals.ThisAddIn.Application.ActiveWorkbook
         Dim currentSheet = currentWorkbook.ActiveSheet()
 
-        cell_val1 = ""
-        rowNo = currentSheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
+        sample_val = ""
 
         tableName = currentSheet.Name
         SQL = "drop table if exists " & db_Name & ";" & vbCrLf & vbCrLf & "create table " & db_Name & "(" & vbCrLf
@@ -30,8 +28,8 @@ Partial Public Class model
         If CheckBox_column.Checked = True Then
             ' Searches up from row 250, so headers below row 250 are ignored. This mode adds no
             ' per-column descriptions.
-            rowNo = currentSheet.Cells(250, cNo).End(Excel.XlDirection.xlUp).Row
-            For i = 1 To rowNo
+            lastField = currentSheet.Cells(250, cNo).End(Excel.XlDirection.xlUp).Row
+            For i = 1 To lastField
 
                 cell_val = currentSheet.Cells(i, cNo).value
 
@@ -44,18 +42,18 @@ Partial Public Class model
 
                 If sampleNo > 0 Then
 
-                    cell_val1 = currentSheet.Cells(i, sampleNo).value & ""
+                    sample_val = currentSheet.Cells(i, sampleNo).value & ""
 
                 End If
 
-                SQL = SQL & "[" & cell_val & "]  nvarchar(255) , --" & currentSheet.Cells(i, commentNo).value & "  " & cell_val1 & vbCrLf
+                SQL = SQL & "[" & cell_val & "]  nvarchar(255) , --" & currentSheet.Cells(i, commentNo).value & "  " & sample_val & vbCrLf
 
             Next
         Else
 
             ' Searches left from column 250, so headers beyond column 250 are ignored.
-            rowNo = currentSheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
-            For i = 1 To rowNo
+            lastField = currentSheet.Cells(cNo, 250).End(Excel.XlDirection.xlToLeft).Column
+            For i = 1 To lastField
 
                 cell_val = currentSheet.Cells(cNo, i).value
                 If trans_flag = 1 Then
@@ -68,10 +66,10 @@ Partial Public Class model
                 If sampleNo > 0 Then
 
                     ' Appending "" turns an empty cell into an empty string.
-                    cell_val1 = currentSheet.Cells(sampleNo, i).value & ""
+                    sample_val = currentSheet.Cells(sampleNo, i).value & ""
 
                 End If
-                SQL = SQL & "[" & cell_val & "] nvarchar(255) , --" & currentSheet.Cells(commentNo, i).value & "  " & cell_val1 & vbCrLf
+                SQL = SQL & "[" & cell_val & "] nvarchar(255) , --" & currentSheet.Cells(commentNo, i).value & "  " & sample_val & vbCrLf
 
                 comment = comment & "EXEC sys.sp_addextendedproperty @name=N'MS_Description', " &
                     "@value=N'" & Replace(currentSheet.Cells(commentNo, i).value & "", "'", "''") & "' , @level0type=N'SCHEMA',@level0name=N'dbo', @level1type=N'TABLE'," & "@level1name=N'TABLE_NAME', @level2type=N'COLUMN',@level2name=N'" & cell_val & "';" + vbCrLf
@@ -93,8 +91,6 @@ Partial Public Class model
             SQL = SQL.ToUpper
         End If
 
-        SQL_return = SQL
-
-        Return SQL_return
+        Return SQL
     End Function
 End Class

@@ -14,20 +14,17 @@ Partial Public Class model
         Dim cell_value As String
         Dim sample_cell_value As String = ""
 
-        Dim p, Max_Rows As Long
-        ' Searches left from column 250, so headers past column 250 are ignored. If the last
-        ' header is in column 12, the table gets 12 columns plus uploadTime.
-        Max_Rows = ws.Cells(cNo, 250).End(Microsoft.Office.Interop.Excel.XlDirection.xlToLeft).Column
-        Dim tn As String = ws.Name
+        Dim p, Max_Fields As Long
+        Dim sheet_name As String = ws.Name
 
         Dim sqlstring As String = "drop table if exists " & db_Name & ";" & vbCrLf & vbCrLf & "create table " & db_Name & "(" & vbCrLf
-        Dim commentString As String = "comment on table " & db_Name & " is '" & Replace(tn, "'", "''") & "'; " & vbCrLf
+        Dim commentString As String = "comment on table " & db_Name & " is '" & Replace(sheet_name, "'", "''") & "'; " & vbCrLf
 
         If CheckBox_column.Checked Then
-            ' Same search upward from row 250 when the headers run down a column.
-            Max_Rows = ws.Cells(250, cNo).End(Microsoft.Office.Interop.Excel.XlDirection.xlUp).Row
+            ' Searches up from row 250 when the headers run down a column.
+            Max_Fields = ws.Cells(250, cNo).End(Microsoft.Office.Interop.Excel.XlDirection.xlUp).Row
 
-            For p = 1 To Max_Rows
+            For p = 1 To Max_Fields
                 cell_value = ws.Cells(p, cNo).value
                 If trans_flag = 1 Then
                     cell_value = getpy(cell_value)
@@ -42,9 +39,11 @@ Partial Public Class model
                 commentString = commentString & "comment on column " & db_Name & "." & cell_value & " is '" & Replace(ws.Cells(p, commentNo).value & "", "'", "''") & "';" & vbCrLf
             Next
         Else
-            Max_Rows = ws.Cells(cNo, 250).End(Microsoft.Office.Interop.Excel.XlDirection.xlToLeft).Column
+            ' Searches left from column 250, so headers past column 250 are ignored. If the last
+            ' header is in column 12, the table gets 12 columns plus uploadTime.
+            Max_Fields = ws.Cells(cNo, 250).End(Microsoft.Office.Interop.Excel.XlDirection.xlToLeft).Column
 
-            For p = 1 To Max_Rows
+            For p = 1 To Max_Fields
                 cell_value = ws.Cells(cNo, p).value
                 If trans_flag = 1 Then
                     cell_value = getpy(cell_value)
@@ -70,8 +69,6 @@ Partial Public Class model
             sqlstring = sqlstring.ToLower
         ElseIf CheckBox_upper.Checked Then
             sqlstring = sqlstring.ToUpper
-        Else
-
         End If
 
         create_ORACLE_SQL_from_exl = sqlstring
