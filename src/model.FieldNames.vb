@@ -14,7 +14,7 @@ Partial Public Class model
 
     Public Function geten(ByVal str As String) As String
         ' Any failure while requesting or parsing returns the input unchanged.
-        On Error GoTo L0
+        On Error GoTo ErrorHandler
         Dim response As String
         Dim pos As Integer
         Dim postData As String
@@ -27,7 +27,7 @@ Partial Public Class model
         ' reply.
         response = Mid(response, pos + 6, Len(response) - pos - 11)
         Return Replace(response, " ", "_")
-L0:
+ErrorHandler:
         Return str
     End Function
 
