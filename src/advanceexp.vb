@@ -163,7 +163,7 @@ Public Class advanceexp
         Dim checkarr(250) As Boolean
         Dim kk As Long
 
-        Dim messlog As Long
+        Dim messlog As MsgBoxResult
         Dim escheck, topcheck, hcheck, gcheck As Boolean
         Dim j, m, endrow As Long
         Dim datastr, col_extra_data, datastr3, lastlevel, validdata As String
@@ -212,7 +212,7 @@ Public Class advanceexp
             If desktop Then
                 filename = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\" & currentsheet.Name & Format(Now, "yyyyMMdd") & ".csv"
             ElseIf Me.RadioButton_sheet.Checked Then
-                myworkbook.Application.ScreenUpdating = 0
+                myworkbook.Application.ScreenUpdating = False
                 filename = System.IO.Path.Combine(location, "tmp.csv")
                 ' In sheet mode rows go to a new sheet through writesheetline. tmp.csv is still
                 ' opened, and it receives nothing.
@@ -306,7 +306,7 @@ Public Class advanceexp
                                     If topcheck Then
                                         topcheck = False
                                         messlog = MsgBox("检测到你有隐藏的列" & Chr(13) & Chr(10) & "是否导出隐藏的数据?" & Chr(13) & Chr(10), vbYesNo, "隐藏确认")
-                                        If messlog = 6 Then
+                                        If messlog = MsgBoxResult.Yes Then
                                             hcheck = False
                                         Else
                                             Continue For
@@ -352,7 +352,7 @@ Public Class advanceexp
                                     escheck = False
                                     messlog = MsgBox("检测到你有筛选或隐藏的行" & Chr(13) & Chr(10) & "是否导出筛选或隐藏的数据?" & Chr(13) & Chr(10) & "注意:可见最后行以下的隐藏行不会被导出", vbYesNo, "隐藏确认")
 
-                                    If messlog = 6 Then
+                                    If messlog = MsgBoxResult.Yes Then
                                         gcheck = False
                                     Else
                                         Continue For
@@ -389,10 +389,10 @@ Public Class advanceexp
                                     Globals.ThisAddIn.Application.Goto(currentsheet.Cells(kk, startcol), True)
                                     messlog = MsgBox("检查到重复数据为:" & datastr & ",所在行:" & kk & vbCrLf & ",你可以选择(是)保留,(否)过滤,(取消)不再校验?", vbYesNoCancel, "重复校验")
                                     Me.TextBox_result_label.Text = "重复数据:" & datastr & ",所在行:" & kk
-                                    If messlog = 7 Then
+                                    If messlog = MsgBoxResult.No Then
                                         checkarr(250) = False
                                         Continue For
-                                    ElseIf messlog = 2 Then
+                                    ElseIf messlog = MsgBoxResult.Cancel Then
                                         checkarr(0) = False
                                     Else
                                         checkarr(250) = True
@@ -425,11 +425,11 @@ Public Class advanceexp
                                     Me.TextBox_result_label.Text = "检查到非数字类型,值为:" & validdata & ",所在行:" & kk & "列:" & j
                                     ' No closes the file and leaves the lines written so far.
                                     ' Cancel disables the check for this column only.
-                                    If messlog = 7 Then
+                                    If messlog = MsgBoxResult.No Then
                                         myfile.Close()
-                                        myworkbook.Application.ScreenUpdating = 1
+                                        myworkbook.Application.ScreenUpdating = True
                                         Exit Sub
-                                    ElseIf messlog = 2 Then
+                                    ElseIf messlog = MsgBoxResult.Cancel Then
                                         checkarr(j) = False
                                     End If
                                 End If
@@ -472,7 +472,7 @@ Public Class advanceexp
                                     If topcheck Then
                                         topcheck = False
                                         messlog = MsgBox("检测到你有隐藏的列" & Chr(13) & Chr(10) & "是否导出隐藏的数据?" & Chr(13) & Chr(10), vbYesNo, "隐藏确认")
-                                        If messlog = 6 Then
+                                        If messlog = MsgBoxResult.Yes Then
                                             hcheck = False
                                         Else
                                             Continue For
@@ -515,7 +515,7 @@ Public Class advanceexp
                                     escheck = False
                                     messlog = MsgBox("检测到你有筛选或隐藏的行" & Chr(13) & Chr(10) & "是否导出筛选或隐藏的数据?" & Chr(13) & Chr(10) & "注意:可见最后行以下的隐藏行不会被导出", vbYesNo, "隐藏确认")
 
-                                    If messlog = 6 Then
+                                    If messlog = MsgBoxResult.Yes Then
                                         gcheck = False
                                     Else
                                         Continue For
@@ -549,11 +549,11 @@ Public Class advanceexp
                                     Globals.ThisAddIn.Application.Goto(currentsheet.Cells(kk - 1, j), True)
                                     messlog = MsgBox("检查到类型不一致,上一行值为:" & lastlevel & ",当前行值为:" & datastr3 & ",所在行:" & kk & "列:" & j & vbCrLf & "你可以选择(是)继续,(否)停止,(取消)不再校验此列?", vbYesNoCancel, "数字校验")
                                     Me.TextBox_result_label.Text = "检查到类型不一致,上一行值为:" & lastlevel & ",当前行值为:" & datastr3 & ",所在行:" & kk & "列:" & j
-                                    If messlog = 7 Then
+                                    If messlog = MsgBoxResult.No Then
                                         myfile.Close()
-                                        myworkbook.Application.ScreenUpdating = 1
+                                        myworkbook.Application.ScreenUpdating = True
                                         Exit Sub
-                                    ElseIf messlog = 2 Then
+                                    ElseIf messlog = MsgBoxResult.Cancel Then
                                         checkarr(j) = False
                                     End If
 
@@ -581,11 +581,11 @@ Public Class advanceexp
                                 Globals.ThisAddIn.Application.Goto(currentsheet.Cells(kk - 1, j), True)
                                 messlog = MsgBox("检查到类型不一致,上一行值为:" & lastlevel & ",当前行值为:" & validdata & ",所在行:" & kk & "列:" & j & vbCrLf & "你可以选择(是)继续,(否)停止,(取消)不再校验?", vbYesNoCancel, "数字校验")
                                 Me.TextBox_result_label.Text = "检查到类型不一致,上一行值为:" & lastlevel & ",当前行值为:" & validdata & ",所在行:" & kk & "列:" & j
-                                If messlog = 7 Then
+                                If messlog = MsgBoxResult.No Then
                                     myfile.Close()
-                                    myworkbook.Application.ScreenUpdating = 1
+                                    myworkbook.Application.ScreenUpdating = True
                                     Exit Sub
-                                ElseIf messlog = 2 Then
+                                ElseIf messlog = MsgBoxResult.Cancel Then
                                     checkarr(j) = False
                                 End If
 
@@ -603,10 +603,10 @@ Public Class advanceexp
                                     Globals.ThisAddIn.Application.Goto(currentsheet.Cells(kk, startcol), True)
                                     messlog = MsgBox("检查到重复数据为:" & datastr & ",所在行:" & kk & vbCrLf & "你可以选择(是)保留,(否)过滤,(取消)不再校验?", vbYesNoCancel, "重复校验")
                                     Me.TextBox_result_label.Text = "重复数据:" & datastr & ",所在行:" & kk
-                                    If messlog = 7 Then
+                                    If messlog = MsgBoxResult.No Then
                                         checkarr(250) = False
                                         Continue For
-                                    ElseIf messlog = 2 Then
+                                    ElseIf messlog = MsgBoxResult.Cancel Then
                                         checkarr(0) = False
                                         If Not checkarr(250) Then
                                             Continue For
@@ -653,7 +653,7 @@ Public Class advanceexp
                 Me.TextBox_result_label.Text = "共导出" & (endrow - start_row + 1) & "行" & (rightcell - startcol + 1) & "列记录到文件:" & filename
             End If
 
-            myworkbook.Application.ScreenUpdating = 1
+            myworkbook.Application.ScreenUpdating = True
             ' Settings are saved only after an export that completes.
             Me.saveConfig("upload_setup")
 
@@ -661,7 +661,7 @@ Public Class advanceexp
             ' kk shows the sheet row being processed when the error occurred.
             MsgBox("导出错误，请检查原因 行数：" & kk & "或寻求vendor.example检查问题:" & Err.Description)
             Me.TextBox_result_label.Text = "导出错误，请检查原因 行数：" & kk & "或寻求vendor.example检查问题:" & Err.Description
-            myworkbook.Application.ScreenUpdating = 1
+            myworkbook.Application.ScreenUpdating = True
         End Try
     End Sub
     Private Function string_format_check(a As String, b As String) As Boolean
