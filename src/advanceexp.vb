@@ -154,7 +154,7 @@ Public Class advanceexp
 
     Public Sub saveTextFile_exl(ByVal start_row As Long, Optional ByVal value_column As Long = 0, Optional ByVal with_head As Boolean = True, Optional ByVal code As String = "utf-8", Optional ByVal de As String = ",", Optional ByVal gentime As Boolean = False, Optional ByVal mlevel As Long = 1, Optional startcol As Long = 1, Optional titlerow As Long = 1, Optional desktop As Boolean = False, Optional zerocheck As Boolean = True)
         Dim myworkbook As Microsoft.Office.Interop.Excel.Workbook = Globals.ThisAddIn.Application.ActiveWorkbook
-        Dim mytextfile, myencoding, currentsheet As Object
+        Dim newsheet, myencoding, currentsheet As Object
         Dim mydefaultrow As New System.Collections.Generic.List(Of String)
         ' checkarr packs three kinds of state. Index 0 is True while duplicate prompts are still
         ' shown. Index 250 is True when duplicates are kept and False when they are filtered.
@@ -166,7 +166,7 @@ Public Class advanceexp
         Dim messlog As MsgBoxResult
         Dim escheck, topcheck, hcheck, gcheck As Boolean
         Dim j, m, endrow As Long
-        Dim datastr, col_extra_data, datastr3, lastlevel, validdata As String
+        Dim datastr, col_extra_data, datastr3, lastvalue, validdata As String
         currentsheet = myworkbook.ActiveSheet
         escheck = True
         topcheck = True
@@ -216,7 +216,7 @@ Public Class advanceexp
                 filename = System.IO.Path.Combine(location, "tmp.csv")
                 ' In sheet mode rows go to a new sheet through writesheetline. tmp.csv is still
                 ' opened, and it receives nothing.
-                mytextfile = myworkbook.Sheets.Add()
+                newsheet = myworkbook.Sheets.Add()
             ElseIf Me.RadioButton_share.Checked Then
                 Dim l As Long
                 Dim mytitle_i As String = ""
@@ -337,7 +337,7 @@ Public Class advanceexp
                             datastr = datastr & "Data"
                         End If
                         If Me.RadioButton_sheet.Checked Then
-                            writesheetline(mytextfile, datastr, de, sheetline)
+                            writesheetline(newsheet, datastr, de, sheetline)
                             sheetline = sheetline + 1
                         Else
                             myfile.WriteLine(datastr)
@@ -453,7 +453,7 @@ Public Class advanceexp
                                 ' field.
                                 datastr = datastr3 & leftcell & Replace(Replace(Replace(validdata, de, ""), Chr(10), ""), Chr(13), "") & col_extra_data
                                 If Me.RadioButton_sheet.Checked Then
-                                    writesheetline(mytextfile, datastr, de, sheetline)
+                                    writesheetline(newsheet, datastr, de, sheetline)
                                     sheetline = sheetline + 1
                                 Else
                                     myfile.WriteLine(datastr)
@@ -499,7 +499,7 @@ Public Class advanceexp
                         End If
 
                         If Me.RadioButton_sheet.Checked Then
-                            writesheetline(mytextfile, datastr, de, sheetline)
+                            writesheetline(newsheet, datastr, de, sheetline)
                             sheetline = sheetline + 1
                         Else
                             myfile.WriteLine(datastr)
@@ -541,14 +541,14 @@ Public Class advanceexp
                             ' nothing above it and is skipped.
                             If Me.CheckBox_validate.Checked = True And checkarr(j) And kk > start_row Then
                                 If Me.CheckBox_format_text.Checked Then
-                                    lastlevel = currentsheet.Cells(kk - 1, j).text
+                                    lastvalue = currentsheet.Cells(kk - 1, j).text
                                 Else
-                                    lastlevel = currentsheet.Cells(kk - 1, j).value
+                                    lastvalue = currentsheet.Cells(kk - 1, j).value
                                 End If
-                                If string_format_check(datastr3, lastlevel) Then
+                                If string_format_check(datastr3, lastvalue) Then
                                     Globals.ThisAddIn.Application.Goto(currentsheet.Cells(kk - 1, j), True)
-                                    messlog = MsgBox("检查到类型不一致,上一行值为:" & lastlevel & ",当前行值为:" & datastr3 & ",所在行:" & kk & "列:" & j & vbCrLf & "你可以选择(是)继续,(否)停止,(取消)不再校验此列?", vbYesNoCancel, "数字校验")
-                                    Me.TextBox_result_label.Text = "检查到类型不一致,上一行值为:" & lastlevel & ",当前行值为:" & datastr3 & ",所在行:" & kk & "列:" & j
+                                    messlog = MsgBox("检查到类型不一致,上一行值为:" & lastvalue & ",当前行值为:" & datastr3 & ",所在行:" & kk & "列:" & j & vbCrLf & "你可以选择(是)继续,(否)停止,(取消)不再校验此列?", vbYesNoCancel, "数字校验")
+                                    Me.TextBox_result_label.Text = "检查到类型不一致,上一行值为:" & lastvalue & ",当前行值为:" & datastr3 & ",所在行:" & kk & "列:" & j
                                     If messlog = MsgBoxResult.No Then
                                         myfile.Close()
                                         myworkbook.Application.ScreenUpdating = True
@@ -572,15 +572,15 @@ Public Class advanceexp
                         ' last column.
                         If Me.CheckBox_validate.Checked = True And checkarr(j) And kk > start_row Then
                             If Me.CheckBox_format_text.Checked Then
-                                lastlevel = currentsheet.Cells(kk - 1, j).text
+                                lastvalue = currentsheet.Cells(kk - 1, j).text
                             Else
-                                lastlevel = currentsheet.Cells(kk - 1, j).value
+                                lastvalue = currentsheet.Cells(kk - 1, j).value
                             End If
 
-                            If string_format_check(validdata, lastlevel) Then
+                            If string_format_check(validdata, lastvalue) Then
                                 Globals.ThisAddIn.Application.Goto(currentsheet.Cells(kk - 1, j), True)
-                                messlog = MsgBox("检查到类型不一致,上一行值为:" & lastlevel & ",当前行值为:" & validdata & ",所在行:" & kk & "列:" & j & vbCrLf & "你可以选择(是)继续,(否)停止,(取消)不再校验?", vbYesNoCancel, "数字校验")
-                                Me.TextBox_result_label.Text = "检查到类型不一致,上一行值为:" & lastlevel & ",当前行值为:" & validdata & ",所在行:" & kk & "列:" & j
+                                messlog = MsgBox("检查到类型不一致,上一行值为:" & lastvalue & ",当前行值为:" & validdata & ",所在行:" & kk & "列:" & j & vbCrLf & "你可以选择(是)继续,(否)停止,(取消)不再校验?", vbYesNoCancel, "数字校验")
+                                Me.TextBox_result_label.Text = "检查到类型不一致,上一行值为:" & lastvalue & ",当前行值为:" & validdata & ",所在行:" & kk & "列:" & j
                                 If messlog = MsgBoxResult.No Then
                                     myfile.Close()
                                     myworkbook.Application.ScreenUpdating = True
@@ -629,7 +629,7 @@ Public Class advanceexp
                         End If
 
                         If Me.RadioButton_sheet.Checked Then
-                            writesheetline(mytextfile, datastr, de, sheetline)
+                            writesheetline(newsheet, datastr, de, sheetline)
                             sheetline = sheetline + 1
                         Else
                             myfile.WriteLine(datastr)
@@ -643,7 +643,7 @@ Public Class advanceexp
                 myfile.Close()
             End Using
             If Me.RadioButton_sheet.Checked Then
-                mytextfile.activate
+                newsheet.activate
                 ' These counts come from the row and column bounds, not from the number of lines
                 ' written.
                 Me.TextBox_result_label.Text = "共导出" & (endrow - start_row + 1) & "行" & (rightcell - startcol + 1) & "列记录到当前Sheet"
@@ -774,9 +774,9 @@ Public Class advanceexp
     ''' <summary>
     ''' Fields are written from column 1 of row rowi, one cell per field.
     ''' </summary>
-    Private Sub writesheetline(mysheet As Object, myarr As String, de As String, rowi As Long)
+    Private Sub writesheetline(mysheet As Object, myline As String, de As String, rowi As Long)
         Dim strarr As Object, j As Long
-        strarr = myarr.Split(de)
+        strarr = myline.Split(de)
         With mysheet
             For j = 0 To UBound(strarr)
                 .cells(rowi, j + 1) = strarr(j)
