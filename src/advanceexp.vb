@@ -323,7 +323,7 @@ Public Class advanceexp
                             End If
                             ' Delimiter, CR and LF are removed because fields are not quoted, so
                             ' each record stays on one line with a fixed field count.
-                            datastr3 = Replace(Replace(Replace(Trim(datastr3), de, ""), Chr(10), ""), Chr(13), "")
+                            datastr3 = clean_field(Trim(datastr3), de)
                             datastr = datastr & datastr3 & de
                         Next
                         ' Unpivot header: dimension titles, then C1 to Cmlevel, then Data, and
@@ -372,7 +372,7 @@ Public Class advanceexp
                             Else
                                 datastr3 = currentsheet.Cells(kk, j).value
                             End If
-                            datastr3 = Replace(Replace(Replace(Trim(datastr3), de, ""), Chr(10), ""), Chr(13), "")
+                            datastr3 = clean_field(Trim(datastr3), de)
                             datastr = datastr & datastr3 & de
                         Next
 
@@ -442,16 +442,16 @@ Public Class advanceexp
                                 ' removed from the header levels and the value.
                                 For m = 0 To mlevel - 1 '回朔过滤
                                     If currentsheet.Cells(titlerow - m, j).MergeCells Then
-                                        leftcell = Replace(Replace(Replace(currentsheet.Cells(titlerow - m, j).MergeArea.Cells(1, 1).value & "", de, ""), Chr(10), ""), Chr(13), "") & de & leftcell
+                                        leftcell = clean_field(currentsheet.Cells(titlerow - m, j).MergeArea.Cells(1, 1).value & "", de) & de & leftcell
                                     Else
-                                        leftcell = Replace(Replace(Replace(currentsheet.Cells(titlerow - m, j).value & "", de, ""), Chr(10), ""), Chr(13), "") & de & leftcell
+                                        leftcell = clean_field(currentsheet.Cells(titlerow - m, j).value & "", de) & de & leftcell
                                     End If
 
                                 Next
                                 ' One output line per non-empty value cell, made of the dimension
                                 ' fields, the header levels, the value and the optional time
                                 ' field.
-                                datastr = datastr3 & leftcell & Replace(Replace(Replace(validdata, de, ""), Chr(10), ""), Chr(13), "") & col_extra_data
+                                datastr = datastr3 & leftcell & clean_field(validdata, de) & col_extra_data
                                 If Me.RadioButton_sheet.Checked Then
                                     writesheetline(newsheet, datastr, de, sheetline)
                                     sheetline = sheetline + 1
@@ -487,7 +487,7 @@ Public Class advanceexp
                             Else
                                 datastr3 = currentsheet.Cells(titlerow, j).value
                             End If
-                            datastr3 = Replace(Replace(Replace(Trim(datastr3), de, ""), Chr(10), ""), Chr(13), "")
+                            datastr3 = clean_field(Trim(datastr3), de)
                             datastr = datastr & datastr3 & de
                         Next
                         If gentime Then
@@ -559,7 +559,7 @@ Public Class advanceexp
 
                                 End If
                             End If
-                            datastr3 = Replace(Replace(Replace(Trim(datastr3), de, ""), Chr(10), ""), Chr(13), "")
+                            datastr3 = clean_field(Trim(datastr3), de)
                             datastr = datastr & datastr3 & de
                         Next
 
@@ -592,7 +592,7 @@ Public Class advanceexp
                             End If
                         End If
 
-                        datastr3 = Replace(Replace(Replace(Trim(validdata), de, ""), Chr(10), ""), Chr(13), "")
+                        datastr3 = clean_field(Trim(validdata), de)
                         datastr = datastr & datastr3 & col_extra_data
                         ' Here the duplicate key is the whole line, including the time field when
                         ' it is on. Unlike the unpivot branch, Cancel also drops the current row
@@ -664,6 +664,12 @@ Public Class advanceexp
             myworkbook.Application.ScreenUpdating = True
         End Try
     End Sub
+    ''' <summary>
+    ''' Removes the delimiter, LF and CR from a field.
+    ''' </summary>
+    Private Function clean_field(ByVal value As String, ByVal de As String) As String
+        Return Replace(Replace(Replace(value, de, ""), Chr(10), ""), Chr(13), "")
+    End Function
     Private Function string_format_check(a As String, b As String) As Boolean
         ' This returns True only for a numeric/text, date/text or numeric/date pair. Examples:
         ' "12" and "abc" give True, "abc" and "xyz" give False, and any empty side gives False.
